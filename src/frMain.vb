@@ -22,7 +22,7 @@ Public Class frMain
         AddHandler wc.DownloadFileCompleted, AddressOf terminou
         Try
             wc.Credentials = credm
-            wc.DownloadFileAsync(New Uri("Ftp://www.cyraren.com/" + MyFile), Application.StartupPath + "\Tmp.exe")
+            wc.DownloadFileAsync(New Uri(My.Settings.ServidorFTP + MyFile), Application.StartupPath + "\Tmp.exe")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Copiar executável")
         End Try
@@ -36,7 +36,7 @@ Public Class frMain
         If e.Error Is Nothing Then
             'OK
             'Fechar o exe do SS
-            KillProcesso(MyFile)
+            KillProcesso(IO.Path.GetFileNameWithoutExtension(MyFile))
             'Copiar
             FileCopy(Application.StartupPath + "\Tmp.exe", Application.StartupPath + "\" + MyFile)
             Shell(Application.StartupPath + "\" + MyFile, AppWinStyle.NormalFocus, False)

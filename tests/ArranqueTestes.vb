@@ -44,6 +44,28 @@ Public Class ArranqueTestes
         Return True
     End Function
 
+    ' Servidor FTP real (pyftpdlib) numa porta livre, com o login do programa; o config da cópia aponta para ele.
+    Private Function Servidor() As String
+        Dim pastaFtp = Directory.CreateDirectory(Path.Combine(Pasta, "ftp")).FullName
+        Dim livre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        livre.Start()
+        Dim porta = CType(livre.LocalEndpoint, Net.IPEndPoint).Port
+        livre.Stop()
+        Iniciar("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p " & porta & " -u ftp_update -P YOUR_FTP_PASSWORD -d " & pastaFtp)
+        Dim config = Path.Combine(Pasta, "QuameDor.exe.config")
+        File.WriteAllText(config, File.ReadAllText(config).Replace("Ftp://www.cyraren.com/", "ftp://127.0.0.1:" & porta & "/"))
+        Assert.True(Esperar(Function()
+                                Try
+                                    Using c As New Net.Sockets.TcpClient("127.0.0.1", porta)
+                                        Return True
+                                    End Using
+                                Catch
+                                    Return False
+                                End Try
+                            End Function))
+        Return pastaFtp
+    End Function
+
     <Theory>
     <InlineData("outro")>
     <InlineData("a b")>
@@ -52,6 +74,32 @@ Public Class ArranqueTestes
         Updater(argumentos)
         Assert.True(Esperar(Function() Janela("^Cyraren - Update APP[0-9.]+$")))
         Assert.False(Janela("Descarregar"))
+    End Sub
+
+    <Fact>
+    Public Sub ActualizacaoSubstituiFechaAAntigaEArrancaANova()
+        Dim servido = Path.Combine(Servidor(), "Nova.exe")
+        File.Copy(Path.Combine(Pasta, "QuameDor.exe"), servido) ' a nova versão: sem argumentos mostra a recusa
+        Dim antiga = Path.Combine(Directory.CreateDirectory(Path.Combine(Pasta, "antiga")).FullName, "Nova.exe")
+        File.Copy("/bin/sleep", antiga)
+        Dim copiaAntiga = Iniciar(antiga, "600")
+        Dim p = Updater("v20.UP.FILE Nova.exe")
+        Assert.True(p.WaitForExit(60000))
+        Assert.Equal(File.ReadAllBytes(servido), File.ReadAllBytes(Path.Combine(Pasta, "Nova.exe")))
+        Assert.True(copiaAntiga.HasExited)
+        Assert.True(Esperar(Function() Janela("^Cyraren - Update APP[0-9.]+$")))
+    End Sub
+
+    <Fact>
+    Public Sub FicheiroEmFaltaMostraOErroETermina()
+        Servidor()
+        Dim p = Updater("v20.UP.FILE Nova.exe")
+        Assert.True(Esperar(Function() Janela("^QuameDor$")))
+        Assert.False(File.Exists(Path.Combine(Pasta, "Nova.exe")))
+        Assert.True(Esperar(Function()
+                                Xdotool("search --name ^QuameDor$ windowfocus key Return")
+                                Return p.WaitForExit(1000)
+                            End Function))
     End Sub
 
     ' Termina, pelo seu id, cada processo que o teste arrancou e os que o programa arrancou a partir da pasta.

@@ -13,5 +13,25 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Ftp://www.cyraren.com/")>  _
+        Public ReadOnly Property ServidorFTP() As String
+            Get
+                Return CType(Me("ServidorFTP"),String)
+            End Get
+        End Property
     End Class
+    
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+    Friend Module MySettingsProperty
+        
+        Friend ReadOnly Property Settings() As Global.QuameDor.My.MySettings
+            Get
+                Return Global.QuameDor.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
