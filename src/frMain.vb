@@ -32,7 +32,6 @@ Public Class frMain
         Msg.Text = "( " & (e.BytesReceived \ 1024) & "Kb de " & (e.TotalBytesToReceive \ 1024) & ")"
     End Sub
     Private Sub terminou(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
-        Dim wb As Net.WebClient = sender
         If e.Error Is Nothing Then
             'OK
             'Fechar o exe do SS
