@@ -7,7 +7,7 @@ Public Class frMain
         ' Adicione qualquer inicialização após a chamada InitializeComponent().
         Me.MyFile = sFileCopy
     End Sub
-    Private Sub Form1_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frMain_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         wc = New System.Net.WebClient
         Label1.Text = " Descarregar o ficheiro [" + MyFile + "]"
         Msg.Text = "..."
